@@ -21,6 +21,7 @@ Partial Class TFDetachSvc
     Private Sub InitializeComponent()
         Me.TimerHide = New System.Windows.Forms.Timer()
         Me.TimerShowDelay = New System.Windows.Forms.Timer()
+        Me.TimerLaunchApp = New System.Windows.Forms.Timer()
         Me.SuspendLayout()
         '
         'TimerHide
@@ -46,5 +47,6 @@ Partial Class TFDetachSvc
     End Sub
     Friend WithEvents TimerHide As System.Windows.Forms.Timer
     Friend WithEvents TimerShowDelay As System.Windows.Forms.Timer
+    Friend WithEvents TimerLaunchApp As System.Windows.Forms.Timer
 
 End Class

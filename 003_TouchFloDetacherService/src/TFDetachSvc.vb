@@ -106,6 +106,13 @@ Public Class TFDetachSvc
         Me.TimerShowDelay.Enabled = False
         ShowManila()
 
+        If TFDRegistrySettings.LaunchAppAfterTouchFlo Then
+            ' In seconds, as for the TouchFlo launch delay; TimerLaunchApp_Tick then starts the app.
+            Me.TimerLaunchApp.Interval = TFDRegistrySettings.LaunchAppAfterTouchFloDelayInSeconds * _
+                                         1000
+            Me.TimerLaunchApp.Enabled = True
+        End If
+
         If TFDRegistrySettings.LaunchTouchFloDialerWorkaround Then
             ' This waits up to 240 rounds of about 1 second, roughly 4 minutes, for the main
             ' window to become visible. It runs on the UI thread, so incoming commands queue until
@@ -144,6 +151,11 @@ Public Class TFDetachSvc
                 System.Threading.Thread.Sleep(1000)
             Next
         End If
+    End Sub
+    Private Sub TimerLaunchApp_Tick(ByVal sender As System.Object, _
+                                    ByVal e As System.EventArgs) Handles TimerLaunchApp.Tick
+        Me.TimerLaunchApp.Enabled = False
+        StartProcess(TFDRegistrySettings.LaunchAppAfterTouchFloPath)
     End Sub
     Private Sub TFDetachSvc_Show(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
             MyBase.Activated
@@ -190,20 +202,23 @@ Public Class TFDetachSvc
         Else
             ' This branch also runs when the process exists but its main window is not found, and
             ' it starts another instance.
-            Dim processCmd As Process
-            Try
-                processCmd = New Process()
-                processCmd.StartInfo.FileName = TFDRegistrySettings.TouchFloFullPath
-                processCmd.Start()
-            Catch e As Exception
-                ' The full exception goes to the clipboard, because ShowErr may display nothing
-                ' when errors are disabled.
-                Clipboard.SetDataObject(e.ToString)
-                ShowErr("Unable to start process: " & TFDRegistrySettings.TouchFloFullPath & _
-                        ControlChars.CrLf & ControlChars.CrLf & "Exception details have been " & _
-                        "copied to the clipboard!")
-            End Try
+            StartProcess(TFDRegistrySettings.TouchFloFullPath)
         End If
+    End Sub
+    Private Sub StartProcess(ByVal path As String)
+        Dim processCmd As Process
+        Try
+            processCmd = New Process()
+            processCmd.StartInfo.FileName = path
+            processCmd.Start()
+        Catch e As Exception
+            ' The full exception goes to the clipboard, because ShowErr may display nothing
+            ' when errors are disabled.
+            Clipboard.SetDataObject(e.ToString)
+            ShowErr("Unable to start process: " & path & _
+                    ControlChars.CrLf & ControlChars.CrLf & "Exception details have been " & _
+                    "copied to the clipboard!")
+        End Try
     End Sub
     Private Sub HideManila()
         SetForegroundWindow(GetDesktopWindow)
