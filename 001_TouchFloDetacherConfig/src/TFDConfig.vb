@@ -228,9 +228,10 @@ Public Class TFDConfig
         _todayRSKText = Settings.TFDRegistrySettings.TodayRightSoftKeyText
 
         SetTouchFloMode()
-        ' The handler is called directly because assigning Checked its current value raises no
-        ' CheckStateChanged. Without this call the dependent controls would keep their
+        ' The handlers are called directly because assigning Checked its current value raises no
+        ' CheckStateChanged. Without these calls the dependent controls would keep their
         ' designer enabled state.
+        CheckBoxLaunchOnStartup_CheckStateChanged(Me, EventArgs.Empty)
         CheckBoxLaunchApp_CheckStateChanged(Me, EventArgs.Empty)
     End Sub
 
