@@ -18,7 +18,7 @@ Public MustInherit Class IsolatedTest
     Protected Shared ReadOnly Queue As String = Path.Combine(Folder, "notifications.txt")
 
     Public Sub New()
-        Dispose()
+        Clean()
         Directory.CreateDirectory(Folder)
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/bin/manila.exe"), Manila)
         Environment.SetEnvironmentVariable("COREDLL_WINDOWS", Path.Combine(Folder, "windows"))
@@ -30,7 +30,11 @@ Public MustInherit Class IsolatedTest
         Registry.LocalMachine.CreateSubKey(Key & "\Items")
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        Clean()
+    End Sub
+
+    Private Sub Clean()
         For Each process As ProcessEntry In ProcessEntry.GetProcesses
             If process.ExeFile = "TestManila.exe" Then process.Kill()
         Next
