@@ -29,25 +29,31 @@ Namespace OpenNETCF.WindowsCE.Notification
             Return queue
         End Function
 
+        ''' <summary>The application queued under handle, or "" where that entry is cleared or missing.</summary>
+        Private Shared Function Entry(ByVal lines() As String, ByVal handle As Integer) As String
+            If handle < 1 OrElse handle > lines.Length Then Return ""
+            Return lines(handle - 1).Trim
+        End Function
+
         Public Shared Function GetUserNotificationHandles() As Integer()
             Dim lines() As String = QueueLines()
             Dim found As New List(Of Integer)
-            For index As Integer = 0 To lines.Length - 1
-                If lines(index).Trim <> "" Then found.Add(index + 1)
+            For handle As Integer = 1 To lines.Length
+                If Entry(lines, handle) <> "" Then found.Add(handle)
             Next
             Return found.ToArray
         End Function
 
         Public Shared Function GetUserNotification(ByVal handle As Integer) As UserNotificationInfoHeader
             Dim lines() As String = QueueLines()
-            If handle < 1 OrElse handle > lines.Length OrElse lines(handle - 1).Trim = "" Then Return Nothing
-            Dim trigger As New UserNotificationTrigger With {.Application = lines(handle - 1).Trim}
+            If Entry(lines, handle) = "" Then Return Nothing
+            Dim trigger As New UserNotificationTrigger With {.Application = Entry(lines, handle)}
             Return New UserNotificationInfoHeader With {.UserNotificationTrigger = trigger}
         End Function
 
         Public Shared Function ClearUserNotification(ByVal handle As Integer) As Boolean
             Dim lines() As String = QueueLines()
-            If handle < 1 OrElse handle > lines.Length OrElse lines(handle - 1).Trim = "" Then Return False
+            If Entry(lines, handle) = "" Then Return False
             lines(handle - 1) = ""
             File.WriteAllLines(QueueFile, lines)
             Return True
