@@ -2,6 +2,7 @@ Imports System.IO
 Imports System.Text
 Imports System.Threading
 Imports OpenNETCF.ToolHelp
+Imports TouchFloDetacher.Config
 Imports TouchFloDetacher.Service
 Imports TouchFloDetacher.Settings
 
@@ -54,14 +55,15 @@ Public Class ServiceTests
         Return ProcessEntry.GetProcesses.Count(Function(process) process.ExeFile = "TestManila.exe")
     End Function
 
-    ''' <summary>The window table, sorted: each window's class, then + if visible or - if hidden.</summary>
+    ''' <summary>The window table less the Service's own window, sorted: each window's class, then + if visible or - if hidden.</summary>
     Private Shared Function Windows() As String
         Dim seen As New List(Of String)
         Dim hwnd As IntPtr = TFDetachSvc.GetWindow(TFDetachSvc.GetForegroundWindow, TFDetachSvc.GW.HWNDFIRST)
         Do Until hwnd = IntPtr.Zero
-            Dim name As New StringBuilder(20)
+            Dim name As New StringBuilder(20), owner As UInteger
             TFDetachSvc.GetClassName(hwnd, name, 20)
-            seen.Add(name.ToString & If(TFDetachSvc.IsWindowVisible(hwnd), "+", "-"))
+            TFDetachSvc.GetWindowThreadProcessId(hwnd, owner)
+            If owner <> Process.GetCurrentProcess.Id Then seen.Add(name.ToString & If(TFDetachSvc.IsWindowVisible(hwnd), "+", "-"))
             hwnd = TFDetachSvc.GetWindow(hwnd, TFDetachSvc.GW.HWNDNEXT)
         Loop
         seen.Sort()
@@ -73,6 +75,13 @@ Public Class ServiceTests
         Assert.False(service.Visible)
         Assert.Equal("", Windows())
         Assert.True(PumpUntil(Function() Windows() = "Manila+ menu_worker+"))
+    End Sub
+
+    <Fact> Sub ActivatingTheServiceAfterStartUpClosesIt()
+        Start()
+        Dim activate As Reflection.MethodInfo = GetType(Form).GetMethod("OnActivated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        Assert.Equal("Closing TouchFlo Detacher Service", Assert.Single(Answering(Sub() activate.Invoke(service, {EventArgs.Empty}), Press("OK"))))
+        Assert.True(service.IsDisposed)
     End Sub
 
     <Fact> Sub StartEndsWhileATodayItemIsEnabledAndReportsAFailedLaunch()
@@ -128,6 +137,24 @@ Public Class ServiceTests
         service.HandleWindowMessage(1, 4)
         Assert.Equal("Manila+ menu_worker+", Windows())
         service.HandleWindowMessage(1, 3)
+        Assert.True(PumpUntil(Function() Running() = 0 AndAlso Windows() = ""))
+    End Sub
+
+    ''' <summary>Runs the App that a quick assignment in KeyAssigner fills in, as the phone does when its soft key is pressed.</summary>
+    Private Shared Sub PressSoftKey(ByVal quick As Integer)
+        Using assigner As New KeyAssigner
+            assigner.ComboBoxQuick.SelectedIndex = quick
+            Process.Start("mono", """" & assigner.TextBoxApp.Text & """").WaitForExit()
+        End Using
+    End Sub
+
+    <Fact> Sub QuickAssignedSoftKeysHideShowAndCloseTouchFloThroughTheService()
+        StartBeside(1)
+        PressSoftKey(2)
+        Assert.True(PumpUntil(Function() Windows() = "Manila- menu_worker-"))
+        PressSoftKey(1)
+        Assert.True(PumpUntil(Function() Windows() = "Manila+ menu_worker+"))
+        PressSoftKey(3)
         Assert.True(PumpUntil(Function() Running() = 0 AndAlso Windows() = ""))
     End Sub
 

@@ -24,7 +24,7 @@ Public Class KeyAssigner
 
     Private Function GetAppPath()
         ' The presets expect the helper programs in this assembly's folder.
-        Return System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+        Return System.IO.Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath)
     End Function
 
     Private Sub ComboBoxQuick_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComboBoxQuick.SelectedIndexChanged

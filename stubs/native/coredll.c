@@ -1,7 +1,9 @@
 /* Stand-in for the phone's coredll window manager (Windows CE), which this machine lacks: the nine calls
-   that TFDetachSvc declares, over one table of top-level windows that all processes share. The table is
-   the file $COREDLL_WINDOWS (else /tmp/coredll-windows), in z-order, topmost first; the windows of a
-   process that has ended are dropped. AddWindow is how a stand-in program such as manila.exe opens one. */
+   that TFDetachSvc declares and the two that the soft-key programs declare, over one table of top-level
+   windows that all processes share. The table is the file $COREDLL_WINDOWS (else /tmp/coredll-windows),
+   in z-order, topmost first; the windows of a process that has ended are dropped. AddWindow is how a
+   stand-in such as manila.exe or MessageWindow opens one. A message is posted to a window that has a
+   text as one line "msg wparam lparam" to the MessageWindow stand-in's FIFO, $TMPDIR (else /tmp)/text. */
 #include <fcntl.h>
 #include <stdint.h>
 #include <stdio.h>
@@ -15,7 +17,7 @@
 #define GW_HWNDFIRST 0
 #define GW_HWNDNEXT 2
 
-typedef struct { intptr_t hwnd; unsigned pid; int visible; char cls[64]; } Window;
+typedef struct { intptr_t hwnd; unsigned pid; int visible; char cls[64], text[64]; } Window;
 typedef struct { intptr_t foreground, last; int count; Window win[MAX_WINDOWS]; } Table;
 
 static Table table;
@@ -69,7 +71,7 @@ static void to_top(int i)
     table.win[0] = w;
 }
 
-intptr_t AddWindow(const char *cls)
+intptr_t AddWindow(const char *cls, const char *text, int visible)
 {
     int fd = lock_table();
     intptr_t hwnd = 0;
@@ -78,8 +80,9 @@ intptr_t AddWindow(const char *cls)
         hwnd = w->hwnd = (table.last > DESKTOP ? table.last : DESKTOP) + 1;
         table.last = hwnd;
         w->pid = (unsigned)getpid();
-        w->visible = 1;
+        w->visible = visible;
         snprintf(w->cls, sizeof w->cls, "%s", cls);
+        snprintf(w->text, sizeof w->text, "%s", text);
         to_top(table.count - 1);
     }
     unlock_table(fd);
@@ -163,4 +166,32 @@ int IsWindowVisible(intptr_t hwnd)
     int fd = lock_table(), i = find(hwnd), visible = i >= 0 && table.win[i].visible;
     unlock_table(fd);
     return visible;
+}
+
+intptr_t FindWindow(const char *cls, const char *text)
+{
+    int fd = lock_table(), i;
+    intptr_t hwnd = 0;
+    for (i = 0; i < table.count && !hwnd; i++)
+        if ((!cls || !strcmp(cls, table.win[i].cls)) && (!text || !strcmp(text, table.win[i].text)))
+            hwnd = table.win[i].hwnd;
+    unlock_table(fd);
+    return hwnd;
+}
+
+/* Writes without waiting: when nobody reads the FIFO, nothing is posted. */
+int PostMessage(intptr_t hwnd, unsigned msg, intptr_t wparam, intptr_t lparam)
+{
+    const char *tmp = getenv("TMPDIR");
+    char path[512] = "", line[96];
+    int fd = lock_table(), i = find(hwnd), fifo, n, posted = 0;
+    if (i >= 0 && table.win[i].text[0])
+        snprintf(path, sizeof path, "%s/%s", tmp && *tmp ? tmp : "/tmp", table.win[i].text);
+    unlock_table(fd);
+    if (path[0] && (fifo = open(path, O_WRONLY | O_NONBLOCK)) >= 0) {
+        n = snprintf(line, sizeof line, "%u %ld %ld\n", msg, (long)wparam, (long)lparam);
+        posted = write(fifo, line, n) == n;
+        close(fifo);
+    }
+    return posted;
 }

@@ -4,11 +4,11 @@
 #include <stdint.h>
 #include <unistd.h>
 
-intptr_t AddWindow(const char *cls);
+intptr_t AddWindow(const char *cls, const char *text, int visible);
 
 int main(void)
 {
-    AddWindow("menu_worker");
-    AddWindow("Manila");
+    AddWindow("menu_worker", "", 1);
+    AddWindow("Manila", "", 1);
     for (;;) pause();
 }
