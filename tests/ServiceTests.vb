@@ -57,13 +57,13 @@ Public Class ServiceTests
 
     ''' <summary>The window table less the Service's own window, sorted: each window's class, then + if visible or - if hidden.</summary>
     Private Shared Function Windows() As String
-        Dim seen As New List(Of String)
+        Dim seen As New List(Of String), self As Integer = Process.GetCurrentProcess.Id
         Dim hwnd As IntPtr = TFDetachSvc.GetWindow(TFDetachSvc.GetForegroundWindow, TFDetachSvc.GW.HWNDFIRST)
         Do Until hwnd = IntPtr.Zero
             Dim name As New StringBuilder(20), owner As UInteger
             TFDetachSvc.GetClassName(hwnd, name, 20)
             TFDetachSvc.GetWindowThreadProcessId(hwnd, owner)
-            If owner <> Process.GetCurrentProcess.Id Then seen.Add(name.ToString & If(TFDetachSvc.IsWindowVisible(hwnd), "+", "-"))
+            If owner <> self Then seen.Add(name.ToString & If(TFDetachSvc.IsWindowVisible(hwnd), "+", "-"))
             hwnd = TFDetachSvc.GetWindow(hwnd, TFDetachSvc.GW.HWNDNEXT)
         Loop
         seen.Sort()

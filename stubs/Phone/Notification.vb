@@ -45,9 +45,9 @@ Namespace OpenNETCF.WindowsCE.Notification
         End Function
 
         Public Shared Function GetUserNotification(ByVal handle As Integer) As UserNotificationInfoHeader
-            Dim lines() As String = QueueLines()
-            If Entry(lines, handle) = "" Then Return Nothing
-            Dim trigger As New UserNotificationTrigger With {.Application = Entry(lines, handle)}
+            Dim application As String = Entry(QueueLines(), handle)
+            If application = "" Then Return Nothing
+            Dim trigger As New UserNotificationTrigger With {.Application = application}
             Return New UserNotificationInfoHeader With {.UserNotificationTrigger = trigger}
         End Function
 
