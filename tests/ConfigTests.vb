@@ -13,7 +13,7 @@ Public Class ConfigTests
         form = opened
         Return Answering(Sub()
                              opened.Show()
-                             PumpUntil(Function() opened.PanelOuter.Enabled)
+                             PumpUntil(Function() opened.PanelOuter.Enabled OrElse opened.IsDisposed)
                          End Sub, answers)
     End Function
 

@@ -39,6 +39,10 @@ Public Class SettingsTests
     End Sub
 
     <Fact> Sub TodayItemIsReadOnlyFromASubkeyThatExistsInAnyCase()
+        Registry.LocalMachine.DeleteSubKey(Key & "\Items")
+        Assert.False(TFDRegistrySettings.TF3DTodayEnabled)
+        Assert.False(TFDRegistrySettings.TF2DTodayEnabled)
+        Registry.LocalMachine.CreateSubKey(Key & "\Items")
         Assert.False(TFDRegistrySettings.TF3DTodayEnabled)
         Assert.Empty(Registry.LocalMachine.OpenSubKey(Key & "\Items").GetSubKeyNames)
         Registry.LocalMachine.CreateSubKey(Key & "\Items\TOUCHFLO 3D").SetValue("Enabled", 1, RegistryValueKind.DWord)

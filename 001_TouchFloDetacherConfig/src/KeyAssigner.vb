@@ -7,9 +7,10 @@ Public Class KeyAssigner
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim myselectfile As New SelectFile("")
-        ' Any result other than Cancel copies the chosen file name.
-        If (myselectfile.ShowDialog <> DialogResult.Cancel) Then TextBoxApp.Text = myselectfile.FileName
+        Using myselectfile As New SelectFile("")
+            ' Any result other than Cancel copies the chosen file name.
+            If (myselectfile.ShowDialog <> DialogResult.Cancel) Then TextBoxApp.Text = myselectfile.FileName
+        End Using
     End Sub
 
     Private Sub MenuItemOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItemOK.Click

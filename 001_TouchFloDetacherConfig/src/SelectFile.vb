@@ -2,6 +2,8 @@
 ''' Lets the user pick a file, for a soft key's application. The argument is the folder to start in.
 ''' </summary>
 Public Class SelectFile
+    Implements IDisposable
+
     Private _dialog As New OpenFileDialog
 
     Public Sub New(ByVal startFolder As String)
@@ -17,4 +19,8 @@ Public Class SelectFile
             Return _dialog.FileName
         End Get
     End Property
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        _dialog.Dispose()
+    End Sub
 End Class

@@ -63,10 +63,12 @@ Public Class TFDConfig
                 If Settings.TFDRegistrySettings.TF3DTodayEnabled = True Then
                     MessageBox.Show("Error: Unable to disable Today Item!  Exiting...", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                     Me.Close()
+                    Exit Sub
                 End If
             Else
                 MessageBox.Show("Exiting TouchFlo Detacher Config...", "Exiting", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1)
                 Me.Close()
+                Exit Sub
             End If
         End If
         If Settings.TFDRegistrySettings.TF2DTodayEnabled = True Then
@@ -77,10 +79,12 @@ Public Class TFDConfig
                 If Settings.TFDRegistrySettings.TF2DTodayEnabled = True Then
                     MessageBox.Show("Error: Unable to disable Today Item!  Exiting...", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                     Me.Close()
+                    Exit Sub
                 End If
             Else
                 MessageBox.Show("Exiting TouchFlo Detacher Config...", "Exiting", MessageBoxButtons.OK, MessageBoxIcon.None, MessageBoxDefaultButton.Button1)
                 Me.Close()
+                Exit Sub
             End If
         End If
         ' The controls become usable only after the Today item checks have run.

@@ -178,7 +178,11 @@ Public Class TFDRegistrySettings
             ' Enabled is read only when the subkey already exists, because GetMachineRegValueBool
             ' would otherwise create the subkey and write Enabled into it.
             Dim itemsKey As RegistryKey = Registry.LocalMachine.OpenSubKey(TodayItemsBaseKey, False)
-            Dim names As String() = itemsKey.GetSubKeyNames
+            Dim names As String() = Nothing
+            If (Not (itemsKey) Is Nothing) Then
+                names = itemsKey.GetSubKeyNames
+                itemsKey.Close()
+            End If
             If (Not (names) Is Nothing) Then
                 Dim subKeyName As String
                 For Each subKeyName In names
@@ -201,7 +205,11 @@ Public Class TFDRegistrySettings
     Public Shared Property TF2DTodayEnabled() As Boolean
         Get
             Dim itemsKey As RegistryKey = Registry.LocalMachine.OpenSubKey(TodayItemsBaseKey, False)
-            Dim names As String() = itemsKey.GetSubKeyNames
+            Dim names As String() = Nothing
+            If (Not (itemsKey) Is Nothing) Then
+                names = itemsKey.GetSubKeyNames
+                itemsKey.Close()
+            End If
             If (Not (names) Is Nothing) Then
                 Dim subKeyName As String
                 For Each subKeyName In names
@@ -342,7 +350,7 @@ Public Class TFDRegistrySettings
             ' CreateSubKey opens the key or creates it, so even a read leaves the key behind. A
             ' missing or unreadable value is then written back with the default, so no getter here
             ' is free of side effects.
-            Dim RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
             If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
                 Try
                     ' Any stored integer other than 0 or 1 is rewritten as DWord 1 and read as
@@ -367,7 +375,7 @@ Public Class TFDRegistrySettings
             Else
                 RegistryKey.SetValue(ValueName, 0, RegistryValueKind.DWord)
             End If
-            RegistryKey = Nothing
+            End Using
         Catch ex As Exception
             ' The first exception is kept as the inner exception. The message names only the
             ' value, not the key or the hive.
@@ -378,13 +386,13 @@ Public Class TFDRegistrySettings
     End Function
     Public Shared Sub SetUserRegValueBool(ByVal key As String, ByVal ValueName As String, ByVal Value As Boolean)
         Try
-            Dim RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
             If Value Then
                 RegistryKey.SetValue(ValueName, 1, RegistryValueKind.DWord)
             Else
                 RegistryKey.SetValue(ValueName, 0, RegistryValueKind.DWord)
             End If
-            RegistryKey = Nothing
+            End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [SET " & ValueName & "].  Error: " & ex.Message, ex))
         End Try
@@ -392,7 +400,7 @@ Public Class TFDRegistrySettings
 
     Public Shared Function GetUserRegValueInt(ByVal key As String, ByVal ValueName As String, ByVal DefaultValue As Integer) As Integer
         Try
-            Dim RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
             If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
                 Try
                     ' The stored value is parsed from its text form, so a string value holding "2"
@@ -404,7 +412,7 @@ Public Class TFDRegistrySettings
                 End Try
             End If
             RegistryKey.SetValue(ValueName, DefaultValue, RegistryValueKind.DWord)
-            RegistryKey = Nothing
+            End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [GET " & ValueName & "].  Error: " & ex.Message, ex))
         End Try
@@ -412,17 +420,17 @@ Public Class TFDRegistrySettings
     End Function
     Public Shared Sub SetUserRegValueInt(ByVal key As String, ByVal ValueName As String, ByVal Value As Integer)
         Try
-            Dim RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
             ' This always stores a DWord, whatever kind the value had before.
             RegistryKey.SetValue(ValueName, Value, RegistryValueKind.DWord)
-            RegistryKey = Nothing
+            End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [SET " & ValueName & "].  Error: " & ex.Message, ex))
         End Try
     End Sub
     Public Shared Function GetUserRegValueString(ByVal key As String, ByVal ValueName As String, ByVal DefaultValue As String) As String
         Try
-            Dim RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
             If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
                 Try
                     ' Any stored kind is returned through ToString, so a DWord 2 reads as "2".
@@ -436,7 +444,7 @@ Public Class TFDRegistrySettings
             ' The default is written as REG_SZ, so an empty default still creates the value, and
             ' later reads return that empty string.
             RegistryKey.SetValue(ValueName, DefaultValue, RegistryValueKind.String)
-            RegistryKey = Nothing
+            End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [GET " & ValueName & "].  Error: " & ex.Message, ex))
         End Try
@@ -444,11 +452,11 @@ Public Class TFDRegistrySettings
     End Function
     Public Shared Sub SetUserRegValueString(ByVal key As String, ByVal ValueName As String, ByVal Value As String)
         Try
-            Dim RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
             ' This always stores REG_SZ, replacing whatever kind was stored earlier under the same
             ' name.
             RegistryKey.SetValue(ValueName, Value, RegistryValueKind.String)
-            RegistryKey = Nothing
+            End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [SET " & ValueName & "].  Error: " & ex.Message, ex))
         End Try
@@ -458,7 +466,7 @@ Public Class TFDRegistrySettings
         Try
             ' The read-and-repair rules are the same as in the HKCU version, but the key is
             ' created under HKLM.
-            Dim RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
             If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
                 Try
                     Dim value As Integer = Integer.Parse(RegistryKey.GetValue(ValueName).ToString)
@@ -478,7 +486,7 @@ Public Class TFDRegistrySettings
             Else
                 RegistryKey.SetValue(ValueName, 0, RegistryValueKind.DWord)
             End If
-            RegistryKey = Nothing
+            End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [GET " & ValueName & "].  Error: " & ex.Message, ex))
         End Try
@@ -486,13 +494,13 @@ Public Class TFDRegistrySettings
     End Function
     Public Shared Sub SetMachineRegValueBool(ByVal key As String, ByVal ValueName As String, ByVal Value As Boolean)
         Try
-            Dim RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
             If Value Then
                 RegistryKey.SetValue(ValueName, 1, RegistryValueKind.DWord)
             Else
                 RegistryKey.SetValue(ValueName, 0, RegistryValueKind.DWord)
             End If
-            RegistryKey = Nothing
+            End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [SET " & ValueName & "].  Error: " & ex.Message, ex))
         End Try
@@ -500,7 +508,7 @@ Public Class TFDRegistrySettings
 
     Public Shared Function GetMachineRegValueInt(ByVal key As String, ByVal ValueName As String, ByVal DefaultValue As Integer) As Integer
         Try
-            Dim RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
             If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
                 Try
                     Dim retVal As Integer = Integer.Parse(RegistryKey.GetValue(ValueName).ToString)
@@ -509,7 +517,7 @@ Public Class TFDRegistrySettings
                 End Try
             End If
             RegistryKey.SetValue(ValueName, DefaultValue, RegistryValueKind.DWord)
-            RegistryKey = Nothing
+            End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [GET " & ValueName & "].  Error: " & ex.Message, ex))
         End Try
@@ -517,16 +525,16 @@ Public Class TFDRegistrySettings
     End Function
     Public Shared Sub SetMachineRegValueInt(ByVal key As String, ByVal ValueName As String, ByVal Value As Integer)
         Try
-            Dim RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
             RegistryKey.SetValue(ValueName, Value, RegistryValueKind.DWord)
-            RegistryKey = Nothing
+            End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [SET " & ValueName & "].  Error: " & ex.Message, ex))
         End Try
     End Sub
     Public Shared Function GetMachineRegValueString(ByVal key As String, ByVal ValueName As String, ByVal DefaultValue As String) As String
         Try
-            Dim RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
             If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
                 Try
                     Dim retVal As String = RegistryKey.GetValue(ValueName).ToString
@@ -535,7 +543,7 @@ Public Class TFDRegistrySettings
                 End Try
             End If
             RegistryKey.SetValue(ValueName, DefaultValue, RegistryValueKind.String)
-            RegistryKey = Nothing
+            End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [GET " & ValueName & "].  Error: " & ex.Message, ex))
         End Try
@@ -543,9 +551,9 @@ Public Class TFDRegistrySettings
     End Function
     Public Shared Sub SetMachineRegValueString(ByVal key As String, ByVal ValueName As String, ByVal Value As String)
         Try
-            Dim RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
+            Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
             RegistryKey.SetValue(ValueName, Value, RegistryValueKind.String)
-            RegistryKey = Nothing
+            End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [SET " & ValueName & "].  Error: " & ex.Message, ex))
         End Try

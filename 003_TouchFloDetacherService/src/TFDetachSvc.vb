@@ -78,6 +78,7 @@ Public Class TFDetachSvc
                             "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, _
                             MessageBoxDefaultButton.Button1)
             Me.Close()
+            Exit Sub
         End If
 
         ' Hiding is deferred to a 10 ms timer tick so that it runs after Application.Run has shown
