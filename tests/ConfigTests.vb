@@ -98,8 +98,10 @@ Public Class ConfigTests
             Assert.Equal(pair(1), form.ComboBoxMode.SelectedIndex)
             Assert.Equal(pair(1) = 3, form.PanelAdvancedInner.Enabled)
             If pair(0) < 7 Then
-                If pair(1) < 3 Then Answering(Sub() form.ComboBoxMode.SelectedIndex = 3)
-                Answering(Sub() form.ComboBoxMode.SelectedIndex = pair(1), Press("Yes"))
+                If pair(1) < 3 Then
+                    Answering(Sub() form.ComboBoxMode.SelectedIndex = 3)
+                    Answering(Sub() form.ComboBoxMode.SelectedIndex = pair(1), Press("Yes"))
+                End If
                 form.MenuItemSave.PerformClick()
                 Assert.Equal(pair(0), TFDRegistrySettings.TouchFloMode)
             End If
