@@ -19,8 +19,8 @@ test: build
 
 config: build
 	$(RUN) stubs/TodayItems/$(OUT)/TodayItems.exe
-	$(RUN) 001_TouchFloDetacherConfig/src/$(OUT)/TouchFloDetacherConfig.exe
+	$(RUN) Config/$(OUT)/TouchFloDetacherConfig.exe
 
 service: build
 	$(RUN) stubs/TodayItems/$(OUT)/TodayItems.exe
-	$(RUN) 003_TouchFloDetacherService/src/$(OUT)/TouchFloDetacherService.exe
+	$(RUN) Service/$(OUT)/TouchFloDetacherService.exe
