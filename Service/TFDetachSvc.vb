@@ -9,9 +9,9 @@ Imports TouchFloDetacher.Settings
 ''' </summary>
 Public Class SubClass
     Inherits Microsoft.WindowsCE.Forms.MessageWindow
-    Private _baseClass As TFDetachSvc
-    Public Sub New(ByVal baseClass As TFDetachSvc)
-        _baseClass = baseClass
+    Private _service As TFDetachSvc
+    Public Sub New(ByVal service As TFDetachSvc)
+        _service = service
         ' Senders outside this process can only locate this hidden window through this text, so it
         ' must stay stable.
         Me.Text = "TFDSvcMessageQueue"
@@ -20,7 +20,7 @@ Public Class SubClass
         ' Only messages with this ID are forwarded. Every message, handled or not, still reaches
         ' the base WndProc.
         If m.Msg = &H202 Then
-            _baseClass.HandleWindowMessage(CType(m.WParam, IntPtr).ToInt32, CType(m.LParam, IntPtr).ToInt32)
+            _service.HandleWindowMessage(m.WParam.ToInt32, m.LParam.ToInt32)
         End If
         MyBase.WndProc(m)
     End Sub
@@ -124,8 +124,6 @@ Public Class TFDetachSvc
                     Dim hwnd As IntPtr = FindFirstManilaHwndByClass(TFDRegistrySettings. _
                             TouchFloMainWindowClass)
                     If Not (hwnd = IntPtr.Zero) Then
-                        Dim sb_class As New StringBuilder
-
                         If IsWindowVisible(hwnd) Then
                             Dim counter As Integer = 0
                             System.Threading.Thread.Sleep(500)
@@ -158,7 +156,7 @@ Public Class TFDetachSvc
         Me.TimerLaunchApp.Enabled = False
         StartProcess(TFDRegistrySettings.LaunchAppAfterTouchFloPath)
     End Sub
-    Private Sub TFDetachSvc_Show(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
+    Private Sub TFDetachSvc_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles _
             MyBase.Activated
         ' Once startup has finished, any activation of this form closes the service.
         If _isLoaded Then
