@@ -179,13 +179,12 @@ Public Class TFDRegistrySettings
             ' would otherwise create the subkey and write Enabled into it.
             Dim itemsKey As RegistryKey = Registry.LocalMachine.OpenSubKey(TodayItemsBaseKey, False)
             Dim names As String() = Nothing
-            If (Not (itemsKey) Is Nothing) Then
+            If itemsKey IsNot Nothing Then
                 names = itemsKey.GetSubKeyNames
                 itemsKey.Close()
             End If
-            If (Not (names) Is Nothing) Then
-                Dim subKeyName As String
-                For Each subKeyName In names
+            If names IsNot Nothing Then
+                For Each subKeyName As String In names
                     ' Key names are compared case-insensitively, so the stored subkey may differ
                     ' in case from Manila3DTodayKey.
                     If (subKeyName.ToLower = Manila3DTodayKey.ToLower) Then
@@ -206,13 +205,12 @@ Public Class TFDRegistrySettings
         Get
             Dim itemsKey As RegistryKey = Registry.LocalMachine.OpenSubKey(TodayItemsBaseKey, False)
             Dim names As String() = Nothing
-            If (Not (itemsKey) Is Nothing) Then
+            If itemsKey IsNot Nothing Then
                 names = itemsKey.GetSubKeyNames
                 itemsKey.Close()
             End If
-            If (Not (names) Is Nothing) Then
-                Dim subKeyName As String
-                For Each subKeyName In names
+            If names IsNot Nothing Then
+                For Each subKeyName As String In names
                     If (subKeyName.ToLower = Manila2DTodayKey.ToLower) Then
                         Return GetMachineRegValueBool(TodayItemsBaseKey & "\" & Manila2DTodayKey, "Enabled", False)
                     End If
@@ -406,8 +404,7 @@ Public Class TFDRegistrySettings
                     ' The stored value is parsed from its text form, so a string value holding "2"
                     ' also reads as 2. A non-numeric value is replaced by the default, written as
                     ' a DWord.
-                    Dim retVal As Integer = Integer.Parse(RegistryKey.GetValue(ValueName).ToString)
-                    Return retVal
+                    Return Integer.Parse(RegistryKey.GetValue(ValueName).ToString)
                 Catch
                 End Try
             End If
@@ -436,8 +433,7 @@ Public Class TFDRegistrySettings
                     ' Any stored kind is returned through ToString, so a DWord 2 reads as "2".
                     ' Only a missing value triggers the default; a stored empty string is returned
                     ' unchanged.
-                    Dim retVal As String = RegistryKey.GetValue(ValueName).ToString
-                    Return retVal
+                    Return RegistryKey.GetValue(ValueName).ToString
                 Catch
                 End Try
             End If
@@ -511,8 +507,7 @@ Public Class TFDRegistrySettings
             Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
             If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
                 Try
-                    Dim retVal As Integer = Integer.Parse(RegistryKey.GetValue(ValueName).ToString)
-                    Return retVal
+                    Return Integer.Parse(RegistryKey.GetValue(ValueName).ToString)
                 Catch
                 End Try
             End If
@@ -537,8 +532,7 @@ Public Class TFDRegistrySettings
             Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
             If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
                 Try
-                    Dim retVal As String = RegistryKey.GetValue(ValueName).ToString
-                    Return retVal
+                    Return RegistryKey.GetValue(ValueName).ToString
                 Catch
                 End Try
             End If
