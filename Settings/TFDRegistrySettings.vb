@@ -349,30 +349,30 @@ Public Class TFDRegistrySettings
             ' missing or unreadable value is then written back with the default, so no getter here
             ' is free of side effects.
             Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
-            If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
-                Try
-                    ' Any stored integer other than 0 or 1 is rewritten as DWord 1 and read as
-                    ' True; a stored 5, for example, becomes 1. A value that does not parse as an
-                    ' integer, such as the text "yes", falls through and is overwritten with the
-                    ' default.
-                    Dim value As Integer = Integer.Parse(RegistryKey.GetValue(ValueName).ToString)
-                    If (value = 0) Then
-                        Return False
-                    ElseIf (value = 1) Then
-                        Return True
-                    Else
-                        RegistryKey.SetValue(ValueName, 1, RegistryValueKind.DWord)
-                        Return True
-                    End If
-                Catch
-                End Try
-            End If
+                If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
+                    Try
+                        ' Any stored integer other than 0 or 1 is rewritten as DWord 1 and read as
+                        ' True; a stored 5, for example, becomes 1. A value that does not parse as an
+                        ' integer, such as the text "yes", falls through and is overwritten with the
+                        ' default.
+                        Dim value As Integer = Integer.Parse(RegistryKey.GetValue(ValueName).ToString)
+                        If (value = 0) Then
+                            Return False
+                        ElseIf (value = 1) Then
+                            Return True
+                        Else
+                            RegistryKey.SetValue(ValueName, 1, RegistryValueKind.DWord)
+                            Return True
+                        End If
+                    Catch
+                    End Try
+                End If
 
-            If DefaultValue Then
-                RegistryKey.SetValue(ValueName, 1, RegistryValueKind.DWord)
-            Else
-                RegistryKey.SetValue(ValueName, 0, RegistryValueKind.DWord)
-            End If
+                If DefaultValue Then
+                    RegistryKey.SetValue(ValueName, 1, RegistryValueKind.DWord)
+                Else
+                    RegistryKey.SetValue(ValueName, 0, RegistryValueKind.DWord)
+                End If
             End Using
         Catch ex As Exception
             ' The first exception is kept as the inner exception. The message names only the
@@ -385,11 +385,11 @@ Public Class TFDRegistrySettings
     Public Shared Sub SetUserRegValueBool(ByVal key As String, ByVal ValueName As String, ByVal Value As Boolean)
         Try
             Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
-            If Value Then
-                RegistryKey.SetValue(ValueName, 1, RegistryValueKind.DWord)
-            Else
-                RegistryKey.SetValue(ValueName, 0, RegistryValueKind.DWord)
-            End If
+                If Value Then
+                    RegistryKey.SetValue(ValueName, 1, RegistryValueKind.DWord)
+                Else
+                    RegistryKey.SetValue(ValueName, 0, RegistryValueKind.DWord)
+                End If
             End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [SET " & ValueName & "].  Error: " & ex.Message, ex))
@@ -399,16 +399,16 @@ Public Class TFDRegistrySettings
     Public Shared Function GetUserRegValueInt(ByVal key As String, ByVal ValueName As String, ByVal DefaultValue As Integer) As Integer
         Try
             Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
-            If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
-                Try
-                    ' The stored value is parsed from its text form, so a string value holding "2"
-                    ' also reads as 2. A non-numeric value is replaced by the default, written as
-                    ' a DWord.
-                    Return Integer.Parse(RegistryKey.GetValue(ValueName).ToString)
-                Catch
-                End Try
-            End If
-            RegistryKey.SetValue(ValueName, DefaultValue, RegistryValueKind.DWord)
+                If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
+                    Try
+                        ' The stored value is parsed from its text form, so a string value holding "2"
+                        ' also reads as 2. A non-numeric value is replaced by the default, written as
+                        ' a DWord.
+                        Return Integer.Parse(RegistryKey.GetValue(ValueName).ToString)
+                    Catch
+                    End Try
+                End If
+                RegistryKey.SetValue(ValueName, DefaultValue, RegistryValueKind.DWord)
             End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [GET " & ValueName & "].  Error: " & ex.Message, ex))
@@ -418,8 +418,8 @@ Public Class TFDRegistrySettings
     Public Shared Sub SetUserRegValueInt(ByVal key As String, ByVal ValueName As String, ByVal Value As Integer)
         Try
             Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
-            ' This always stores a DWord, whatever kind the value had before.
-            RegistryKey.SetValue(ValueName, Value, RegistryValueKind.DWord)
+                ' This always stores a DWord, whatever kind the value had before.
+                RegistryKey.SetValue(ValueName, Value, RegistryValueKind.DWord)
             End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [SET " & ValueName & "].  Error: " & ex.Message, ex))
@@ -428,18 +428,18 @@ Public Class TFDRegistrySettings
     Public Shared Function GetUserRegValueString(ByVal key As String, ByVal ValueName As String, ByVal DefaultValue As String) As String
         Try
             Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
-            If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
-                Try
-                    ' Any stored kind is returned through ToString, so a DWord 2 reads as "2".
-                    ' Only a missing value triggers the default; a stored empty string is returned
-                    ' unchanged.
-                    Return RegistryKey.GetValue(ValueName).ToString
-                Catch
-                End Try
-            End If
-            ' The default is written as REG_SZ, so an empty default still creates the value, and
-            ' later reads return that empty string.
-            RegistryKey.SetValue(ValueName, DefaultValue, RegistryValueKind.String)
+                If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
+                    Try
+                        ' Any stored kind is returned through ToString, so a DWord 2 reads as "2".
+                        ' Only a missing value triggers the default; a stored empty string is returned
+                        ' unchanged.
+                        Return RegistryKey.GetValue(ValueName).ToString
+                    Catch
+                    End Try
+                End If
+                ' The default is written as REG_SZ, so an empty default still creates the value, and
+                ' later reads return that empty string.
+                RegistryKey.SetValue(ValueName, DefaultValue, RegistryValueKind.String)
             End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [GET " & ValueName & "].  Error: " & ex.Message, ex))
@@ -449,9 +449,9 @@ Public Class TFDRegistrySettings
     Public Shared Sub SetUserRegValueString(ByVal key As String, ByVal ValueName As String, ByVal Value As String)
         Try
             Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(key)
-            ' This always stores REG_SZ, replacing whatever kind was stored earlier under the same
-            ' name.
-            RegistryKey.SetValue(ValueName, Value, RegistryValueKind.String)
+                ' This always stores REG_SZ, replacing whatever kind was stored earlier under the same
+                ' name.
+                RegistryKey.SetValue(ValueName, Value, RegistryValueKind.String)
             End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [SET " & ValueName & "].  Error: " & ex.Message, ex))
@@ -463,25 +463,25 @@ Public Class TFDRegistrySettings
             ' The read-and-repair rules are the same as in the HKCU version, but the key is
             ' created under HKLM.
             Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
-            If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
-                Try
-                    Dim value As Integer = Integer.Parse(RegistryKey.GetValue(ValueName).ToString)
-                    If (value = 0) Then
-                        Return False
-                    ElseIf (value = 1) Then
-                        Return True
-                    Else
-                        RegistryKey.SetValue(ValueName, 1, RegistryValueKind.DWord)
-                        Return True
-                    End If
-                Catch
-                End Try
-            End If
-            If DefaultValue Then
-                RegistryKey.SetValue(ValueName, 1, RegistryValueKind.DWord)
-            Else
-                RegistryKey.SetValue(ValueName, 0, RegistryValueKind.DWord)
-            End If
+                If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
+                    Try
+                        Dim value As Integer = Integer.Parse(RegistryKey.GetValue(ValueName).ToString)
+                        If (value = 0) Then
+                            Return False
+                        ElseIf (value = 1) Then
+                            Return True
+                        Else
+                            RegistryKey.SetValue(ValueName, 1, RegistryValueKind.DWord)
+                            Return True
+                        End If
+                    Catch
+                    End Try
+                End If
+                If DefaultValue Then
+                    RegistryKey.SetValue(ValueName, 1, RegistryValueKind.DWord)
+                Else
+                    RegistryKey.SetValue(ValueName, 0, RegistryValueKind.DWord)
+                End If
             End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [GET " & ValueName & "].  Error: " & ex.Message, ex))
@@ -491,11 +491,11 @@ Public Class TFDRegistrySettings
     Public Shared Sub SetMachineRegValueBool(ByVal key As String, ByVal ValueName As String, ByVal Value As Boolean)
         Try
             Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
-            If Value Then
-                RegistryKey.SetValue(ValueName, 1, RegistryValueKind.DWord)
-            Else
-                RegistryKey.SetValue(ValueName, 0, RegistryValueKind.DWord)
-            End If
+                If Value Then
+                    RegistryKey.SetValue(ValueName, 1, RegistryValueKind.DWord)
+                Else
+                    RegistryKey.SetValue(ValueName, 0, RegistryValueKind.DWord)
+                End If
             End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [SET " & ValueName & "].  Error: " & ex.Message, ex))
@@ -505,13 +505,13 @@ Public Class TFDRegistrySettings
     Public Shared Function GetMachineRegValueInt(ByVal key As String, ByVal ValueName As String, ByVal DefaultValue As Integer) As Integer
         Try
             Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
-            If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
-                Try
-                    Return Integer.Parse(RegistryKey.GetValue(ValueName).ToString)
-                Catch
-                End Try
-            End If
-            RegistryKey.SetValue(ValueName, DefaultValue, RegistryValueKind.DWord)
+                If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
+                    Try
+                        Return Integer.Parse(RegistryKey.GetValue(ValueName).ToString)
+                    Catch
+                    End Try
+                End If
+                RegistryKey.SetValue(ValueName, DefaultValue, RegistryValueKind.DWord)
             End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [GET " & ValueName & "].  Error: " & ex.Message, ex))
@@ -521,7 +521,7 @@ Public Class TFDRegistrySettings
     Public Shared Sub SetMachineRegValueInt(ByVal key As String, ByVal ValueName As String, ByVal Value As Integer)
         Try
             Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
-            RegistryKey.SetValue(ValueName, Value, RegistryValueKind.DWord)
+                RegistryKey.SetValue(ValueName, Value, RegistryValueKind.DWord)
             End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [SET " & ValueName & "].  Error: " & ex.Message, ex))
@@ -530,13 +530,13 @@ Public Class TFDRegistrySettings
     Public Shared Function GetMachineRegValueString(ByVal key As String, ByVal ValueName As String, ByVal DefaultValue As String) As String
         Try
             Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
-            If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
-                Try
-                    Return RegistryKey.GetValue(ValueName).ToString
-                Catch
-                End Try
-            End If
-            RegistryKey.SetValue(ValueName, DefaultValue, RegistryValueKind.String)
+                If (RegistryKey.GetValue(ValueName) IsNot Nothing) Then
+                    Try
+                        Return RegistryKey.GetValue(ValueName).ToString
+                    Catch
+                    End Try
+                End If
+                RegistryKey.SetValue(ValueName, DefaultValue, RegistryValueKind.String)
             End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [GET " & ValueName & "].  Error: " & ex.Message, ex))
@@ -546,7 +546,7 @@ Public Class TFDRegistrySettings
     Public Shared Sub SetMachineRegValueString(ByVal key As String, ByVal ValueName As String, ByVal Value As String)
         Try
             Using RegistryKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
-            RegistryKey.SetValue(ValueName, Value, RegistryValueKind.String)
+                RegistryKey.SetValue(ValueName, Value, RegistryValueKind.String)
             End Using
         Catch ex As Exception
             Throw (New Exception("Unable to open registry [SET " & ValueName & "].  Error: " & ex.Message, ex))
