@@ -23,7 +23,7 @@ Public Class KeyAssigner
         Close()
     End Sub
 
-    Private Function GetAppPath()
+    Private Function GetAppPath() As String
         ' The presets expect the helper programs in this assembly's folder.
         Return System.IO.Path.GetDirectoryName(New Uri(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase).LocalPath)
     End Function

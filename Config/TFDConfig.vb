@@ -11,7 +11,7 @@ Public Class TFDConfig
     ''' <summary>
     ''' False only while SetTouchFloMode changes the combo selection programmatically.
     ''' </summary>
-    Private _warnOnRadioChange As Boolean = True
+    Private _warnOnModeChange As Boolean = True
     ''' <summary>
     ''' The combo index to restore when the user declines a preset. It is kept in step with
     ''' every accepted or programmatic selection.
@@ -162,14 +162,12 @@ Public Class TFDConfig
             'Yes, proceed
 
             Cursor.Current = Cursors.WaitCursor
-            Dim handle As Integer
-            Dim nuinfo As UserNotificationInfoHeader
-            For Each handle In Notify.GetUserNotificationHandles
-                nuinfo = Notify.GetUserNotification(handle)
+            For Each handle As Integer In Notify.GetUserNotificationHandles
+                Dim nuinfo As UserNotificationInfoHeader = Notify.GetUserNotification(handle)
                 ' The path is lowercased and compared with an all-lowercase literal, so letter
                 ' case is ignored. The same executable at any other path does not match. The
                 ' Nothing checks skip entries that have no trigger or no application.
-                If (Not (nuinfo Is Nothing) AndAlso Not (nuinfo.UserNotificationTrigger Is Nothing) AndAlso Not (nuinfo.UserNotificationTrigger.Application Is Nothing) AndAlso _
+                If (nuinfo IsNot Nothing AndAlso nuinfo.UserNotificationTrigger IsNot Nothing AndAlso nuinfo.UserNotificationTrigger.Application IsNot Nothing AndAlso _
                     nuinfo.UserNotificationTrigger.Application.ToLower = "\windows\manilaactivatetoday.exe") Then
 
                     'triggers for manila_activate today and it's running from \Windows\
@@ -301,7 +299,7 @@ Public Class TFDConfig
         ' Assigning SelectedIndex below raises SelectedIndexChanged. Clearing this flag keeps
         ' that handler from prompting and from overwriting the advanced fields with preset
         ' values.
-        _warnOnRadioChange = False
+        _warnOnModeChange = False
         Select Case _touchFloMode
             Case 0 'TF3D
                 ComboBoxMode.SelectedIndex = 0
@@ -321,7 +319,7 @@ Public Class TFDConfig
                 ' Custom is the only mode in which the advanced fields can be edited.
                 PanelAdvancedInner.Enabled = True
         End Select
-        _warnOnRadioChange = True
+        _warnOnModeChange = True
     End Sub
 
 #End Region
@@ -333,7 +331,7 @@ Public Class TFDConfig
 
         ' changeMode guards against re-entry. Setting SelectedIndex back to _lastIndex in the
         ' No branch raises this event again, and the flag makes that nested call do nothing.
-        If changeMode = True AndAlso _warnOnRadioChange = True Then
+        If changeMode = True AndAlso _warnOnModeChange = True Then
             changeMode = False
 
             ' Indices 0 to 2 are presets. Index 3 is Custom.
